@@ -1,0 +1,38 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class RaldeVan
+    Inherits System.Windows.Forms.TextBox
+
+    'TextBox overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Private AutoScaleMode As System.Windows.Forms.AutoScaleMode
+
+    'NOTE: The following procedure is required by the Component Designer
+    'It can be modified using the Component Designer.  Do not modify it
+    'using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        '
+        'RaldeVan
+        '
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.ShortcutsEnabled = False
+        Me.ResumeLayout(False)
+
+    End Sub
+
+
+End Class
