@@ -35,6 +35,8 @@ Public Class RaldeVan
         NumberAndAlphabet
         Decimals
         NationalCode
+        PersionType
+        DateType
     End Enum
 
     Private mInputType As Inputs
@@ -329,6 +331,16 @@ Public Class RaldeVan
                 If Char.IsNumber(keyC) Then
                     Return True
                 End If
+            ' Letters of the Arabic-script block, which holds the Persian letters.
+            Case RaldeVan.Inputs.PersionType
+                If (Char.IsLetter(keyC) And keyC >= ChrW(&H600) And keyC <= ChrW(&H6FF)) Or Char.IsWhiteSpace(keyC) Then
+                    Return True
+                End If
+            ' Only digits and '/'. The date itself is checked in ValidateDate on Validating.
+            Case RaldeVan.Inputs.DateType
+                If Char.IsNumber(keyC) Or keyC = "/" Then
+                    Return True
+                End If
 
 
         End Select
@@ -373,6 +385,24 @@ Public Class RaldeVan
                 Return False
             End If
         End If
+    End Function
+
+    ''' <summary>
+    ''' Accepts year/month/day only when the Persian (solar hijri) calendar holds that date, so
+    ''' 1403/12/30 passes and 1402/12/30 does not.
+    ''' </summary>
+    Private Function ValidateDate(ByVal txt As String) As Boolean
+        Dim parts() As String = txt.Split("/"c)
+        If parts.Length <> 3 Then
+            Return False
+        End If
+        Try
+            Dim pc As New System.Globalization.PersianCalendar()
+            pc.ToDateTime(Int32.Parse(parts(0)), Int32.Parse(parts(1)), Int32.Parse(parts(2)), 0, 0, 0, 0)
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
     End Function
 #End Region
 
@@ -594,6 +624,13 @@ Public Class RaldeVan
                             err.SetIconAlignment(Me, ErrorIconAlignment.MiddleLeft)
                             err.SetIconPadding(Me, 5)
                             err.SetError(Me, "کد ملی وارد شده معتبر نمی باشد")
+                            e.Cancel = True
+                        End If
+                    Case Inputs.DateType
+                        If Not ValidateDate(Me.Text.Trim) Then
+                            err.SetIconAlignment(Me, ErrorIconAlignment.MiddleLeft)
+                            err.SetIconPadding(Me, 5)
+                            err.SetError(Me, "تاریخ وارد شده معتبر نمی باشد")
                             e.Cancel = True
                         End If
                     Case Inputs.Numbers

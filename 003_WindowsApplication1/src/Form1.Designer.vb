@@ -71,7 +71,7 @@ Partial Class Form1
         Me.RaldeVan3.AllowNull = False
         Me.RaldeVan3.Highlight = False
         Me.RaldeVan3.HighlightColor = System.Drawing.Color.Empty
-        Me.RaldeVan3.InputType = MyControls.NordeNor.RaldeVan.Inputs.FloatType
+        Me.RaldeVan3.InputType = MyControls.NordeNor.RaldeVan.Inputs.Decimals
         Me.RaldeVan3.Location = New System.Drawing.Point(23, 324)
         Me.RaldeVan3.Margin = New System.Windows.Forms.Padding(2)
         Me.RaldeVan3.Name = "RaldeVan3"
@@ -109,7 +109,7 @@ Partial Class Form1
         Me.RaldeVan1.AllowNull = False
         Me.RaldeVan1.Highlight = False
         Me.RaldeVan1.HighlightColor = System.Drawing.Color.Empty
-        Me.RaldeVan1.InputType = MyControls.NordeNor.RaldeVan.Inputs.FloatType
+        Me.RaldeVan1.InputType = MyControls.NordeNor.RaldeVan.Inputs.Decimals
         Me.RaldeVan1.Location = New System.Drawing.Point(23, 278)
         Me.RaldeVan1.Name = "RaldeVan1"
         Me.RaldeVan1.OnFocusSelText = False
@@ -138,7 +138,7 @@ Partial Class Form1
         DataGridViewCellStyle4.NullValue = Nothing
         Me.Column1.DefaultCellStyle = DataGridViewCellStyle4
         Me.Column1.HeaderText = "Column1"
-        Me.Column1.InputType = MyControls.NordeNor.RaldeVan.Inputs.FloatType
+        Me.Column1.InputType = MyControls.NordeNor.RaldeVan.Inputs.Decimals
         Me.Column1.Name = "Column1"
         Me.Column1.Separator = True
         Me.Column1.Width = 150
