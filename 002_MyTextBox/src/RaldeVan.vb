@@ -131,8 +131,22 @@ Partial Public Class RaldeVan : Inherits TextBox
             End If
         End Get
         Set(ByVal value As String)
-            MyBase.Text = value
+            ' Mono raises TextChanged again for the same grouped text, because it compares the new
+            ' value with the stripped Text; assigning only a changed value ends that loop.
+            If value <> MyBase.Text Then
+                MyBase.Text = value
+            End If
         End Set
+    End Property
+
+    ''' <summary>
+    ''' The length of the text as shown, commas included, as on .NET; Mono measures the stripped
+    ''' Text, which would leave the caret before the last digits.
+    ''' </summary>
+    Public Overrides ReadOnly Property TextLength() As Integer
+        Get
+            Return MyBase.Text.Length
+        End Get
     End Property
 #End Region
 
