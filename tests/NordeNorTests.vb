@@ -1,0 +1,127 @@
+Imports MyControls.NordeNor
+
+''' <summary>
+''' MyControls.NordeNor: NumToStr and RaldeVan's key filter, grouping, Validating and highlight.
+''' </summary>
+Public Class NordeNorTests
+    Inherits UiTest
+
+    Private Shared Function Box(ByVal inputType As RaldeVan.Inputs, Optional ByVal negative As Boolean = False, Optional ByVal separator As Boolean = False) As RaldeVan
+        Dim b As New RaldeVan()
+        b.InputType = inputType
+        b.AllowNegative = negative
+        b.Separator = separator
+        Return b
+    End Function
+
+    <Fact>
+    Public Sub NumToStrSpellsNumbersAndRefusesWhatThePatternRefuses()
+        Assert.Equal("يك ميليون و دويست و سي و چهار هزار و پانصد و شصت و هفت", New NumToStr().GetStringOfNumber(1234567))
+        Assert.Equal("منفی دوازده ممیز پنج دهم", New NumToStr().GetStringOfNumber("-12.5"))
+        Assert.Equal("عدد وارد شده نامتعارف می باشد" & vbNewLine & "اعداد تا 15 رقم و اعشار تا 3 رقم مجاز می باشد", New NumToStr().GetStringOfNumber("1234567890123456"))
+    End Sub
+
+    <Theory>
+    <InlineData(RaldeVan.Inputs.Numbers, False, "", "5"c, True)>
+    <InlineData(RaldeVan.Inputs.Numbers, False, "", "-"c, False)>
+    <InlineData(RaldeVan.Inputs.Numbers, True, "", "-"c, True)>
+    <InlineData(RaldeVan.Inputs.Numbers, True, "-1", "-"c, False)>
+    <InlineData(RaldeVan.Inputs.Numbers, False, "1", ChrW(8), True)>
+    <InlineData(RaldeVan.Inputs.Decimals, False, "1", "."c, True)>
+    <InlineData(RaldeVan.Inputs.Decimals, False, "1.5", "."c, False)>
+    <InlineData(RaldeVan.Inputs.Decimals, False, "1", "-"c, False)>
+    <InlineData(RaldeVan.Inputs.Decimals, True, "1.5", "-"c, True)>
+    <InlineData(RaldeVan.Inputs.Decimals, True, "-1", "-"c, False)>
+    <InlineData(RaldeVan.Inputs.Alphabets, False, "", "a"c, True)>
+    <InlineData(RaldeVan.Inputs.Alphabets, False, "", "5"c, False)>
+    <InlineData(RaldeVan.Inputs.NumberAndAlphabet, False, "", "5"c, True)>
+    <InlineData(RaldeVan.Inputs.NumberAndAlphabet, False, "", "-"c, False)>
+    <InlineData(RaldeVan.Inputs.Standard, False, "", "-"c, True)>
+    <InlineData(RaldeVan.Inputs.NationalCode, False, "", "5"c, True)>
+    <InlineData(RaldeVan.Inputs.NationalCode, False, "", "a"c, False)>
+    <InlineData(RaldeVan.Inputs.PersionType, False, "", "س"c, True)>
+    <InlineData(RaldeVan.Inputs.PersionType, False, "", " "c, True)>
+    <InlineData(RaldeVan.Inputs.PersionType, False, "", "a"c, False)>
+    <InlineData(RaldeVan.Inputs.PersionType, False, "", "5"c, False)>
+    <InlineData(RaldeVan.Inputs.DateType, False, "", "5"c, True)>
+    <InlineData(RaldeVan.Inputs.DateType, False, "", "/"c, True)>
+    <InlineData(RaldeVan.Inputs.DateType, False, "", "-"c, False)>
+    Public Sub KeysAreFilteredByInputType(ByVal inputType As RaldeVan.Inputs, ByVal negative As Boolean, ByVal text As String, ByVal key As Char, ByVal passes As Boolean)
+        Dim b = Box(inputType, negative)
+        b.Text = text
+        Assert.Equal(passes, Press(b, key))
+    End Sub
+
+    <Theory>
+    <InlineData(RaldeVan.Inputs.Numbers, "1234567", "1,234,567")>
+    <InlineData(RaldeVan.Inputs.Numbers, "-1234567", "-1,234,567")>
+    <InlineData(RaldeVan.Inputs.Decimals, "-1234567.25", "-1,234,567.25")>
+    Public Sub TypingGroupsThousandsAndKeepsTheCaretAtTheEnd(ByVal inputType As RaldeVan.Inputs, ByVal typed As String, ByVal shows As String)
+        Dim b = Box(inputType, True, True)
+        Type(b, typed)
+        Assert.Equal(shows, Shown(b))
+        Assert.Equal(typed, b.Text)
+        Assert.Equal(shows.Length, b.SelectionStart)
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyBoxFailsValidatingUnlessAllowNullAndValidatedClearsTheError()
+        Dim b = Box(RaldeVan.Inputs.Standard)
+        Assert.False(Validate(b))
+        Assert.Equal("کادر ورود اطلاعات خالی می باشد", ErrorOf(b))
+        b.Text = "x"
+        Assert.True(Validate(b))
+        Assert.Equal("", ErrorOf(b))
+        Dim n = Box(RaldeVan.Inputs.Numbers)
+        n.AllowNull = True
+        Assert.True(Validate(n))
+    End Sub
+
+    <Theory>
+    <InlineData(RaldeVan.Inputs.NationalCode, False, "1234567891", True)>
+    <InlineData(RaldeVan.Inputs.NationalCode, False, "1234567890", False)>
+    <InlineData(RaldeVan.Inputs.Numbers, False, "1234567890123456", False)>
+    <InlineData(RaldeVan.Inputs.Numbers, True, "-123456789012345", True)>
+    <InlineData(RaldeVan.Inputs.Decimals, False, "1.2345", False)>
+    <InlineData(RaldeVan.Inputs.Decimals, False, "-12.5", False)>
+    <InlineData(RaldeVan.Inputs.Decimals, True, "-12.5", True)>
+    <InlineData(RaldeVan.Inputs.DateType, False, "1403/09/24", True)>
+    <InlineData(RaldeVan.Inputs.DateType, False, "1403/12/30", True)>
+    <InlineData(RaldeVan.Inputs.DateType, False, "1402/12/30", False)>
+    <InlineData(RaldeVan.Inputs.DateType, False, "1403/13/01", False)>
+    <InlineData(RaldeVan.Inputs.DateType, False, "1403/09", False)>
+    <InlineData(RaldeVan.Inputs.DateType, False, "1403//24", False)>
+    Public Sub ValidatingChecksTheTextByInputType(ByVal inputType As RaldeVan.Inputs, ByVal negative As Boolean, ByVal text As String, ByVal passes As Boolean)
+        Dim b = Box(inputType, negative)
+        b.Text = text
+        Assert.Equal(passes, Validate(b))
+    End Sub
+
+    <Fact>
+    Public Sub TheDateErrorIsShownInPersian()
+        Dim b = Box(RaldeVan.Inputs.DateType)
+        b.Text = "1402/12/30"
+        Validate(b)
+        Assert.Equal("تاریخ وارد شده معتبر نمی باشد", ErrorOf(b))
+    End Sub
+
+    <Fact>
+    Public Sub EnterFramesTheBoxInHighlightColorAndLeaveRemovesTheFrame()
+        Using f As New Form()
+            Dim b = Box(RaldeVan.Inputs.Standard)
+            b.Highlight = True
+            b.HighlightColor = Color.Red
+            b.SelectedBackColor = Color.Yellow
+            b.Bounds = New Rectangle(10, 20, 100, 20)
+            f.Controls.Add(b)
+            Raise(b, "OnEnter", EventArgs.Empty)
+            Dim frame = f.Controls.OfType(Of Label)().Single()
+            Assert.Equal(New Rectangle(b.Left - 2, b.Top - 2, b.Width + 4, b.Height + 4), frame.Bounds)
+            Assert.Equal(Color.Red, frame.BackColor)
+            Assert.Equal(Color.Yellow, b.BackColor)
+            Raise(b, "OnLeave", EventArgs.Empty)
+            Assert.Empty(f.Controls.OfType(Of Label)())
+            Assert.Equal(SystemColors.Window, b.BackColor)
+        End Using
+    End Sub
+End Class
