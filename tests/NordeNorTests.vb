@@ -66,15 +66,7 @@ Public Class NordeNorTests
 
     <Fact>
     Public Sub AnEmptyBoxFailsValidatingUnlessAllowNullAndValidatedClearsTheError()
-        Dim b = Box(RaldeVan.Inputs.Standard)
-        Assert.False(Validate(b))
-        Assert.Equal("کادر ورود اطلاعات خالی می باشد", ErrorOf(b))
-        b.Text = "x"
-        Assert.True(Validate(b))
-        Assert.Equal("", ErrorOf(b))
-        Dim n = Box(RaldeVan.Inputs.Numbers)
-        n.AllowNull = True
-        Assert.True(Validate(n))
+        AssertEmptyCheck(Box(RaldeVan.Inputs.Standard), Box(RaldeVan.Inputs.Numbers))
     End Sub
 
     <Theory>
@@ -107,21 +99,6 @@ Public Class NordeNorTests
 
     <Fact>
     Public Sub EnterFramesTheBoxInHighlightColorAndLeaveRemovesTheFrame()
-        Using f As New Form()
-            Dim b = Box(RaldeVan.Inputs.Standard)
-            b.Highlight = True
-            b.HighlightColor = Color.Red
-            b.SelectedBackColor = Color.Yellow
-            b.Bounds = New Rectangle(10, 20, 100, 20)
-            f.Controls.Add(b)
-            Raise(b, "OnEnter", EventArgs.Empty)
-            Dim frame = f.Controls.OfType(Of Label)().Single()
-            Assert.Equal(New Rectangle(b.Left - 2, b.Top - 2, b.Width + 4, b.Height + 4), frame.Bounds)
-            Assert.Equal(Color.Red, frame.BackColor)
-            Assert.Equal(Color.Yellow, b.BackColor)
-            Raise(b, "OnLeave", EventArgs.Empty)
-            Assert.Empty(f.Controls.OfType(Of Label)())
-            Assert.Equal(SystemColors.Window, b.BackColor)
-        End Using
+        AssertHighlight(Box(RaldeVan.Inputs.Standard))
     End Sub
 End Class

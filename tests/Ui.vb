@@ -62,4 +62,40 @@ Public MustInherit Class UiTest
         Dim err As ErrorProvider = CType(box.GetType().GetField("err", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box), ErrorProvider)
         Return err.GetError(box)
     End Function
+
+    ''' <summary>
+    ''' Either part's RaldeVan, bound late: empty text cancels Validating with the empty-field
+    ''' error, Validated clears it, and AllowNull lets empty text pass.
+    ''' </summary>
+    Protected Shared Sub AssertEmptyCheck(ByVal b As Object, ByVal allowsNull As Object)
+        Assert.False(Validate(b))
+        Assert.Equal("کادر ورود اطلاعات خالی می باشد", ErrorOf(b))
+        b.Text = "x"
+        Assert.True(Validate(b))
+        Assert.Equal("", ErrorOf(b))
+        allowsNull.AllowNull = True
+        Assert.True(Validate(allowsNull))
+    End Sub
+
+    ''' <summary>
+    ''' Either part's RaldeVan, bound late: Enter frames it 2 px outside each edge in HighlightColor
+    ''' and applies SelectedBackColor; Leave removes the frame and restores the Window colour.
+    ''' </summary>
+    Protected Shared Sub AssertHighlight(ByVal b As Object)
+        Using f As New Form()
+            b.Highlight = True
+            b.HighlightColor = Color.Red
+            b.SelectedBackColor = Color.Yellow
+            b.Bounds = New Rectangle(10, 20, 100, 20)
+            f.Controls.Add(b)
+            Raise(b, "OnEnter", EventArgs.Empty)
+            Dim frame = f.Controls.OfType(Of Label)().Single()
+            Assert.Equal(New Rectangle(b.Left - 2, b.Top - 2, b.Width + 4, b.Height + 4), frame.Bounds)
+            Assert.Equal(Color.Red, frame.BackColor)
+            Assert.Equal(Color.Yellow, b.BackColor)
+            Raise(b, "OnLeave", EventArgs.Empty)
+            Assert.Empty(f.Controls.OfType(Of Label)())
+            Assert.Equal(SystemColors.Window, b.BackColor)
+        End Using
+    End Sub
 End Class
