@@ -386,6 +386,7 @@ Public Class RaldeVan
             End If
         End If
     End Function
+#End Region
 
     ''' <summary>
     ''' Accepts year/month/day only when the Persian (solar hijri) calendar holds that date, so
@@ -404,7 +405,6 @@ Public Class RaldeVan
             Return False
         End Try
     End Function
-#End Region
 
 #Region "Group"
 
