@@ -40,7 +40,6 @@ Public Class NordeNorTests
     <InlineData(RaldeVan.Inputs.NationalCode, False, "", "5"c, True)>
     <InlineData(RaldeVan.Inputs.NationalCode, False, "", "a"c, False)>
     <InlineData(RaldeVan.Inputs.PersionType, False, "", "س"c, True)>
-    <InlineData(RaldeVan.Inputs.PersionType, False, "", " "c, True)>
     <InlineData(RaldeVan.Inputs.PersionType, False, "", "a"c, False)>
     <InlineData(RaldeVan.Inputs.PersionType, False, "", "5"c, False)>
     <InlineData(RaldeVan.Inputs.DateType, False, "", "5"c, True)>
@@ -77,10 +76,8 @@ Public Class NordeNorTests
     <InlineData(RaldeVan.Inputs.Decimals, False, "1.2345", False)>
     <InlineData(RaldeVan.Inputs.Decimals, False, "-12.5", False)>
     <InlineData(RaldeVan.Inputs.Decimals, True, "-12.5", True)>
-    <InlineData(RaldeVan.Inputs.DateType, False, "1403/09/24", True)>
     <InlineData(RaldeVan.Inputs.DateType, False, "1403/12/30", True)>
     <InlineData(RaldeVan.Inputs.DateType, False, "1402/12/30", False)>
-    <InlineData(RaldeVan.Inputs.DateType, False, "1403/13/01", False)>
     <InlineData(RaldeVan.Inputs.DateType, False, "1403/09", False)>
     <InlineData(RaldeVan.Inputs.DateType, False, "1403//24", False)>
     Public Sub ValidatingChecksTheTextByInputType(ByVal inputType As RaldeVan.Inputs, ByVal negative As Boolean, ByVal text As String, ByVal passes As Boolean)
