@@ -56,11 +56,7 @@ Public Class NordeNorTests
     <InlineData(RaldeVan.Inputs.Numbers, "-1234567", "-1,234,567")>
     <InlineData(RaldeVan.Inputs.Decimals, "-1234567.25", "-1,234,567.25")>
     Public Sub TypingGroupsThousandsAndKeepsTheCaretAtTheEnd(ByVal inputType As RaldeVan.Inputs, ByVal typed As String, ByVal shows As String)
-        Dim b = Box(inputType, True, True)
-        Type(b, typed)
-        Assert.Equal(shows, Shown(b))
-        Assert.Equal(typed, b.Text)
-        Assert.Equal(shows.Length, b.SelectionStart)
+        AssertTypedGroups(Box(inputType, True, True), typed, shows)
     End Sub
 
     <Fact>

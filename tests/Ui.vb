@@ -46,6 +46,16 @@ Public MustInherit Class UiTest
     End Function
 
     ''' <summary>
+    ''' Typed text shows grouped with the caret at the end, while Text returns it ungrouped.
+    ''' </summary>
+    Protected Shared Sub AssertTypedGroups(ByVal box As TextBox, ByVal typed As String, ByVal shows As String)
+        Type(box, typed)
+        Assert.Equal(shows, Shown(box))
+        Assert.Equal(typed, box.Text)
+        Assert.Equal(shows.Length, box.SelectionStart)
+    End Sub
+
+    ''' <summary>
     ''' Raises Validating, then Validated when it was not cancelled; returns whether it passed.
     ''' </summary>
     Protected Shared Function Validate(ByVal box As Control) As Boolean
