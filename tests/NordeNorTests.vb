@@ -21,6 +21,32 @@ Public Class NordeNorTests
         Assert.Equal("عدد وارد شده نامتعارف می باشد" & vbNewLine & "اعداد تا 15 رقم و اعشار تا 3 رقم مجاز می باشد", New NumToStr().GetStringOfNumber("1234567890123456"))
     End Sub
 
+    ''' <summary>
+    ''' The fifth group is trillions, the fraction word follows the number of fraction digits, and a
+    ''' negative number above -1 keeps its sign.
+    ''' </summary>
+    <Theory>
+    <InlineData("1000000000000", "يك تريليون ")>
+    <InlineData("2000000000005", "دو تريليون و پنج")>
+    <InlineData("12.05", "دوازده ممیز پنج صدم")>
+    <InlineData("-0.5", "منفی صفر ممیز پنج دهم")>
+    Public Sub NumToStrSpellsTrillionsFractionDigitsAndTheSignOfSmallNegatives(ByVal num As String, ByVal words As String)
+        Assert.Equal(words, New NumToStr().GetStringOfNumber(num))
+    End Sub
+
+    ''' <summary>
+    ''' Under cultures whose separators are not ',' and '.', typing still groups with ',' and
+    ''' NumToStr still reads '.' as the decimal point.
+    ''' </summary>
+    <Fact>
+    Public Sub GroupingAndSpellingDoNotDependOnTheCulture()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        AssertTypedGroups(Box(RaldeVan.Inputs.Numbers, False, True), "1234567", "1,234,567")
+        Assert.Equal("يك ميليون و دويست و سي و چهار هزار و پانصد و شصت و هفت ممیز پنج دهم", New NumToStr().GetStringOfNumber("1234567.5"))
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fa-IR")
+        AssertTypedGroups(Box(RaldeVan.Inputs.Decimals, False, True), "1234.5", "1,234.5")
+    End Sub
+
     <Theory>
     <InlineData(RaldeVan.Inputs.Numbers, False, "", "5"c, True)>
     <InlineData(RaldeVan.Inputs.Numbers, False, "", "-"c, False)>
@@ -67,6 +93,10 @@ Public Class NordeNorTests
     <Theory>
     <InlineData(RaldeVan.Inputs.NationalCode, False, "1234567891", True)>
     <InlineData(RaldeVan.Inputs.NationalCode, False, "1234567890", False)>
+    <InlineData(RaldeVan.Inputs.NationalCode, False, "0012345687", True)>
+    <InlineData(RaldeVan.Inputs.NationalCode, False, "1234567849", True)>
+    <InlineData(RaldeVan.Inputs.NationalCode, False, "12345678910", False)>
+    <InlineData(RaldeVan.Inputs.NationalCode, False, "۱۲۳۴۵۶۷۸۹۱", False)>
     <InlineData(RaldeVan.Inputs.Numbers, False, "1234567890123456", False)>
     <InlineData(RaldeVan.Inputs.Numbers, True, "-123456789012345", True)>
     <InlineData(RaldeVan.Inputs.Decimals, False, "1.2345", False)>

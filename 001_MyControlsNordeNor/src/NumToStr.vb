@@ -19,7 +19,7 @@ Public Class NumToStr
     New Numbers(300, "سيصد"), New Numbers(400, "چهارصد"), New Numbers(500, "پانصد"), New Numbers(600, "ششصد"), New Numbers(700, "هفتصد"), _
     New Numbers(800, "هشتصد"), New Numbers(900, "نهصد")}
     ''' <summary>
-    ''' searchdes picks one of these fraction suffixes from the value of the digits after '.'.
+    ''' searchdes picks one of these fraction suffixes from the number of digits after '.'.
     ''' </summary>
     Private listOfDesimals As String() = {" دهم", " صدم", " هزارم"}
 
@@ -42,6 +42,7 @@ Public Class NumToStr
 
         Dim myint As Integer = 0
         Dim mydec As Integer = 0
+        Dim mydeclen As Integer = 0
         Dim myCurrency As Long = 0
         Dim isNumeric As Boolean
 
@@ -61,51 +62,53 @@ Public Class NumToStr
             isdec = True
             myint = num.ToString.IndexOf(".") + 1
             mydec = Convert.ToInt32(num.ToString.Substring(myint))
-            myCurrency = Convert.ToInt64(Math.Truncate(Convert.ToDecimal(num)))
+            mydeclen = num.ToString.Length - myint
+            myCurrency = Convert.ToInt64(Math.Truncate(Convert.ToDecimal(num, System.Globalization.CultureInfo.InvariantCulture)))
         Else
             myCurrency = Convert.ToInt64(num)
         End If
 
-        If myCurrency < 0 Then
+        If myCurrency < 0 Or (isdec And num.ToString.StartsWith("-")) Then
             ' The sign is removed before grouping, so the groups contain only digits. The negative
-            ' word is added as a prefix on return.
+            ' word is added as a prefix on return. Above -1 the integer part is 0, so the sign is
+            ' read from the text.
             myCurrency = Math.Abs(myCurrency)
             isnegative = True
         End If
 
-        ' Relies on ',' being the group separator of the current culture. Example: 1234567 becomes
-        ' "1,234,567", which gives three groups and the million case.
-        Dim arr() As String = Split(FormatNumber(myCurrency, 0), ",")
+        ' The invariant culture groups with ','. Example: 1234567 becomes "1,234,567", which gives
+        ' three groups and the million case.
+        Dim arr() As String = Split(myCurrency.ToString("N0", System.Globalization.CultureInfo.InvariantCulture), ",")
         Select Case arr.Length
             Case 1
-                Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0)))) & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydec), Nothing))
+                Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0)))) & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydeclen), Nothing))
             Case 2
                 If CInt(arr(1)) = 0 Then
-                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " هزار ") & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydec), Nothing))
+                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " هزار ") & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydeclen), Nothing))
                 Else
-                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " هزار و " & GetThree(CInt(arr(1)))) & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydec), Nothing))
+                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " هزار و " & GetThree(CInt(arr(1)))) & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydeclen), Nothing))
                 End If
             Case 3
                 If CInt(arr(1)) + CInt(arr(2)) = 0 Then
-                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " ميليون ") & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydec), Nothing))
+                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " ميليون ") & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydeclen), Nothing))
                 Else
                     ' arr(1) + arr(2) concatenates strings: "234" & "567" becomes 234567, which is
                     ' spelled out recursively.
-                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " ميليون و " & New NumToStr().GetStringOfNumber(CLng(arr(1) + arr(2)))) & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydec), Nothing))
+                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " ميليون و " & New NumToStr().GetStringOfNumber(CLng(arr(1) + arr(2)))) & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydeclen), Nothing))
                 End If
 
             Case 4
                 If CInt(arr(1)) + CInt(arr(2)) + CInt(arr(3)) = 0 Then
-                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " ميليارد ") & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydec), Nothing))
+                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " ميليارد ") & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydeclen), Nothing))
                 Else
-                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " ميليارد و " & New NumToStr().GetStringOfNumber(CLng(arr(1) + arr(2) + arr(3)))) & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydec), Nothing))
+                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " ميليارد و " & New NumToStr().GetStringOfNumber(CLng(arr(1) + arr(2) + arr(3)))) & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydeclen), Nothing))
                 End If
 
             Case 5
                 If CInt(arr(1)) + CInt(arr(2)) + CInt(arr(3)) + CInt(arr(4)) = 0 Then
-                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " هزار ") & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydec), Nothing))
+                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " تريليون ") & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydeclen), Nothing))
                 Else
-                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " هزار و " & New NumToStr().GetStringOfNumber(CLng(arr(1) + arr(2) + arr(3) + arr(4)))) & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydec), Nothing))
+                    Return (If(isnegative, "منفی ", Nothing)) & (GetThree(CInt(arr(0))) & " تريليون و " & New NumToStr().GetStringOfNumber(CLng(arr(1) + arr(2) + arr(3) + arr(4)))) & (If(isdec, " ممیز " & GetThree(mydec) & searchdes(mydeclen), Nothing))
                 End If
             Case Else
                 Return Nothing
@@ -156,11 +159,11 @@ Public Class NumToStr
 
     Private Function searchdes(ByVal dess As Integer) As String
         Select Case dess
-            Case Is < 10
+            Case 1
                 Return listOfDesimals(0)
-            Case Is < 100
+            Case 2
                 Return listOfDesimals(1)
-            Case Is < 1000
+            Case 3
                 Return listOfDesimals(2)
 
         End Select

@@ -256,12 +256,12 @@ Public Class RaldeVan
          
 
     Private Sub RaldeVan_Leave(sender As Object, e As EventArgs) Handles Me.Leave
-        ' BackColor is reset to Window only when Highlight is True.
+        ' BackColor is reset to Window on every Leave, which undoes SelectedBackColor.
         If mHighlight = True Then
             Me.Parent.Controls.Remove(lblHighlight)
-            Me.BackColor = System.Drawing.SystemColors.Window
 
         End If
+        Me.BackColor = System.Drawing.SystemColors.Window
     End Sub
 
     Private Sub RaldeVan_MouseClick(sender As Object, e As MouseEventArgs) Handles Me.MouseClick
@@ -352,12 +352,12 @@ Public Class RaldeVan
 
 
     ''' <summary>
-    ''' Check-digit rule for a 10-digit code. The first nine digits are weighted 10 down to 2 and
-    ''' the sum is taken mod 11. A remainder of 0, 1 or 2 must equal the tenth digit; otherwise the
-    ''' tenth digit must equal 11 minus the remainder.
+    ''' Check-digit rule for a code of exactly ten digits 0-9, leading zeros included. The first
+    ''' nine digits are weighted 10 down to 2 and the sum is taken mod 11. A remainder of 0 or 1
+    ''' must equal the tenth digit; otherwise the tenth digit must equal 11 minus the remainder.
     ''' </summary>
-    Private Function ValidateNcode(ByVal NC As Int64) As Boolean
-        If Not IsNumeric(NC) Or NC.ToString.Length < 10 Then
+    Private Function ValidateNcode(ByVal NC As String) As Boolean
+        If Not Regex.IsMatch(NC, "\A[0-9]{10}\z") Then
             Return False
         End If
         Dim Mins, I, Temp, SumT As Integer
@@ -372,7 +372,7 @@ Public Class RaldeVan
         ' Example: for 123456789 the weighted sum is 210 and 210 Mod 11 = 1, so "1234567891" is
         ' accepted.
         Mins = SumT Mod 11
-        If Mins <= 2 Then
+        If Mins < 2 Then
             If Mins = Int32.Parse(NnCode.ToCharArray()(9)) Then
                 Return True
             Else
@@ -478,17 +478,21 @@ Public Class RaldeVan
 #End Region
 
     ''' <summary>
+    ''' Each box keeps one ToolTip for all its hovers.
+    ''' </summary>
+    Private newToolTip As New System.Windows.Forms.ToolTip()
+
+    ''' <summary>
     ''' The Text getter has already removed commas, so the string matches the digit pattern
     ''' GetStringOfNumber expects.
     ''' </summary>
     Private Sub RaldeVan_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseHover
         Dim numtostr As NumToStr = New NumToStr()
-        Dim newToolTip As New System.Windows.Forms.ToolTip()
         newToolTip.IsBalloon = True
         newToolTip.UseFading = True
         newToolTip.AutoPopDelay = 2000
 
-        If InputType = Inputs.Numbers Or InputType = Inputs.Decimals Then
+        If mShowDigitOnTooltip And (InputType = Inputs.Numbers Or InputType = Inputs.Decimals) Then
             newToolTip.SetToolTip(Me, numtostr.GetStringOfNumber(Me.Text.Trim()))
         End If
 
@@ -526,7 +530,7 @@ Public Class RaldeVan
                         End If
                     Else
                         If mSeparator And Me.TextLength > 0 Then
-                            Me.Text = FormatNumber(Me.Text.Trim(), 0, , , True)
+                            Me.Text = ToInt64(Me.Text.Trim).ToString("N0", fm)
                             Me.SelectionStart = Me.TextLength
                         End If
                     End If
@@ -541,7 +545,7 @@ Public Class RaldeVan
                     Exit Sub
                 End If
                 Try
-                    If CheckNegative(ToDecimal(Me.Text.Trim)) Then
+                    If CheckNegative(ToDecimal(Me.Text.Trim, fm)) Then
                         If mSeparator And Me.TextLength > 1 Then
                             ' intNumDecimales 0 leaves the fraction as typed, so a trailing '.'
                             ' survives ("1234." becomes "1,234.") and typing can continue.
@@ -623,9 +627,9 @@ Public Class RaldeVan
     ''' <param name="e"></param>
     ''' <remarks>Shows ErrorTipText</remarks>
     Private Sub RaldeVan_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Validating
-        ' With AllowNull True none of the checks below run. Setting e.Cancel keeps focus in the
-        ' control until the error is corrected.
-        If Not AllowNull Then
+        ' With AllowNull True only empty text skips the checks below. Setting e.Cancel keeps focus
+        ' in the control until the error is corrected.
+        If Not AllowNull Or Not String.IsNullOrEmpty(Me.Text.Trim) Then
             If String.IsNullOrEmpty(Me.Text.Trim) Then
                 err.SetIconAlignment(Me, ErrorIconAlignment.MiddleLeft)
                 err.SetIconPadding(Me, 5)
