@@ -75,7 +75,8 @@ Public MustInherit Class UiTest
 
     ''' <summary>
     ''' Either part's RaldeVan, bound late: empty text cancels Validating with the empty-field
-    ''' error, Validated clears it, and AllowNull lets empty text pass.
+    ''' error, Validated clears it, and AllowNull lets empty text pass, but not a number that is too
+    ''' long.
     ''' </summary>
     Protected Shared Sub AssertEmptyCheck(ByVal b As Object, ByVal allowsNull As Object)
         Assert.False(Validate(b))
@@ -85,6 +86,8 @@ Public MustInherit Class UiTest
         Assert.Equal("", ErrorOf(b))
         allowsNull.AllowNull = True
         Assert.True(Validate(allowsNull))
+        allowsNull.Text = "1234567890123456"
+        Assert.False(Validate(allowsNull))
     End Sub
 
     ''' <summary>

@@ -17,8 +17,10 @@ Public Module Example
         Dim numbers As RaldeVan = Box(RaldeVan.Inputs.Numbers, 20)
         numbers.Separator = True
         numbers.AllowNegative = True
+        numbers.ShowTooltip = True
         Dim decimals As RaldeVan = Box(RaldeVan.Inputs.Decimals, 50)
         decimals.Separator = True
+        decimals.ShowTooltip = True
         Dim highlighted As RaldeVan = Box(RaldeVan.Inputs.Standard, 170)
         highlighted.Highlight = True
         highlighted.HighlightColor = Color.SteelBlue

@@ -82,7 +82,7 @@ Public Class NumToStr
             des = Convert.ToInt32(num.ToString.Substring(dot))
             ' Truncate cuts toward zero, so -3.7 gives a whole part of -3 and the sign stays on
             ' lngNum.
-            lngNum = Convert.ToInt64(Math.Truncate(Convert.ToDecimal(num)))
+            lngNum = Convert.ToInt64(Math.Truncate(Convert.ToDecimal(num, Globalization.CultureInfo.InvariantCulture)))
         Else
             lngNum = Convert.ToInt64(num)
         End If
@@ -94,24 +94,26 @@ Public Class NumToStr
             Return "اعداد  تا 15 رقم مجاز می باشد"
         End If
 
+        ' lds counts the digits after the point, leading zeros included.
         Dim lds As Integer
-        lds = Math.Abs(des)
-        If lds.ToString.Length > 3 Then
+        lds = If(isdec, num.ToString.Length - dot, 0)
+        If lds > 3 Then
             Return "اعداد اعشار تا سه رقم مجاز می باشد"
         End If
 
 
-        If (lngNum < 0) Then
+        ' Above -1 the whole part is 0, so the sign is read from the text.
+        If (lngNum < 0) Or (isdec And num.ToString.StartsWith("-")) Then
             lngNum = Math.Abs(lngNum)
             isnegative = True
         End If
         ' Each element is one group of up to three digits, most significant first, e.g. 1234567
-        ' gives "1", "234", "567". Splitting on a comma relies on FormatNumber using a comma as
-        ' the group separator.
-        sep = Split(FormatNumber(lngNum, 0), ",")
+        ' gives "1", "234", "567". The invariant culture groups with a comma, whatever the
+        ' current culture.
+        sep = Split(lngNum.ToString("N0", Globalization.CultureInfo.InvariantCulture), ",")
 
         '----------------------
-        Dim decPart As String = If(isdec, " ممیز " + GetThree(des) + searchdes(des), Nothing)
+        Dim decPart As String = If(isdec, " ممیز " + GetThree(des) + searchdes(lds), Nothing)
 
         Select Case sep.Length - 1
             Case 0
@@ -146,9 +148,9 @@ Public Class NumToStr
 
             Case 4
                 If (CInt(sep(1)) + CInt(sep(2)) + CInt(sep(3)) + CInt(sep(4))) = 0 Then
-                    Return (If(isnegative, "منفی ", Nothing) + GetThree(CInt(sep(0))) + " هزار " + decPart)
+                    Return (If(isnegative, "منفی ", Nothing) + GetThree(CInt(sep(0))) + " تريليون " + decPart)
                 Else
-                    Return (If(isnegative, "منفی ", Nothing) + GetThree(CInt(sep(0))) + " هزار و " + GetStringOfNumber(sep(1) + sep(2) + sep(3) + sep(4)) + decPart)
+                    Return (If(isnegative, "منفی ", Nothing) + GetThree(CInt(sep(0))) + " تريليون و " + GetStringOfNumber(sep(1) + sep(2) + sep(3) + sep(4)) + decPart)
                 End If
 
             Case Else
@@ -197,16 +199,16 @@ Public Class NumToStr
         Return Nothing
     End Function
     ''' <summary>
-    ''' The unit depends on the size of the decimal digits taken as an integer, e.g. 0.25 gives 25,
-    ''' which takes the hundredths word.
+    ''' The unit depends on the number of decimal digits, e.g. 0.25 and 0.05 have two, which take
+    ''' the hundredths word.
     ''' </summary>
     Private Function searchdes(ByVal dess As Integer) As String
         Select Case dess
-            Case Is < 10
+            Case 1
                 Return listOfDesimals(0)
-            Case Is < 100
+            Case 2
                 Return listOfDesimals(1)
-            Case Is < 1000
+            Case 3
                 Return listOfDesimals(2)
             Case Else
 

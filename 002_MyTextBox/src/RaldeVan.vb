@@ -298,15 +298,14 @@ Partial Public Class RaldeVan : Inherits TextBox
 
 
     ''' <summary>
-    ''' Weighted check of the first ten digits: digits 1 to 9 are multiplied by 10 down to 2 and
-    ''' summed mod 11. A remainder up to 2 must equal digit 10, otherwise 11 minus it must. For
+    ''' Weighted check of exactly ten digits: digits 1 to 9 are multiplied by 10 down to 2 and
+    ''' summed mod 11. A remainder below 2 must equal digit 10, otherwise 11 minus it must. For
     ''' 1000000001 the sum is 10 and 10 mod 11 is 10, so digit 10 must be 11 - 10 = 1, and it
     ''' passes.
     ''' </summary>
-    Private Function ValidateNcode(ByVal NC As Long) As Boolean
-        ' Any value under ten digits returns False, including a code whose leading zeros were
-        ' dropped when it became a Long. Digits after the tenth are never read.
-        If Not IsNumeric(NC) Or NC.ToString.Length < 10 Then
+    Private Function ValidateNcode(ByVal NC As String) As Boolean
+        ' Anything but ten digits 0-9 returns False; leading zeros are kept in the text.
+        If Not System.Text.RegularExpressions.Regex.IsMatch(NC, "\A[0-9]{10}\z") Then
             Return False
         End If
         Dim nstr As String = NC.ToString
@@ -318,7 +317,7 @@ Partial Public Class RaldeVan : Inherits TextBox
         Next
         Dim umod As Integer = somCod Mod 11
         Dim kontrNey As Integer = Int32.Parse(nstr.ToCharArray()(9))
-        If umod <= 2 Then
+        If umod < 2 Then
             If umod = kontrNey Then
                 Return True
             Else : Return False
@@ -335,18 +334,25 @@ Partial Public Class RaldeVan : Inherits TextBox
         Dim decimal_length As Integer = 0
         Dim abs_decimal_length As Integer = 0
         Dim num As Long = 0
-        If inputs.ToString.Contains(".") Then
-            decimal_length = inputs.ToString.IndexOf(".") + 1
-            abs_decimal_length = Convert.ToInt32(inputs.ToString.Substring(decimal_length))
-            num = Convert.ToInt64(Math.Truncate(Convert.ToDecimal(inputs)))
-        Else
-            num = Convert.ToInt64(inputs)
-        End If
+        ' Text that does not convert, such as a lone "-", a trailing "." or more than 19 digits, is
+        ' no valid number.
+        Try
+            If inputs.ToString.Contains(".") Then
+                decimal_length = inputs.ToString.IndexOf(".") + 1
+                abs_decimal_length = Convert.ToInt32(inputs.ToString.Substring(decimal_length))
+                num = Convert.ToInt64(Math.Truncate(Convert.ToDecimal(inputs, Globalization.CultureInfo.InvariantCulture)))
+            Else
+                num = Convert.ToInt64(inputs)
+            End If
+        Catch ex As Exception
+            Return False
+        End Try
         Dim abs_num As Long = Math.Abs(num)
         If abs_num.ToString.Length > 15 Then
             Return False
         Else
-            Dim abs_decimal As Integer = Math.Abs(abs_decimal_length)
+            ' The digits after the point as typed, so leading zeros count.
+            Dim abs_decimal As String = If(decimal_length > 0, inputs.Substring(decimal_length), "")
             If abs_decimal.ToString.Length > 3 Then
                 Return False
             Else
@@ -396,15 +402,18 @@ Partial Public Class RaldeVan : Inherits TextBox
         If blnNegativo Then strResto = "-" & strResto 'If the number was negative, show again the sign
         Return strResto
     End Function
+    ''' <summary>
+    ''' One ToolTip serves every hover of the box.
+    ''' </summary>
+    Private tip As New ToolTip
     Private Sub RaldeVan_MouseHover(sender As Object, e As EventArgs) Handles Me.MouseHover
         Dim NUM As New NumToStr
-        ' A new ToolTip is created on every hover.
-        Dim tip As New ToolTip
         tip.IsBalloon = True
         tip.UseFading = True
         ' Shows the tip for 2000 ms. The text passed to NumToStr has no commas, because it comes
         ' through the Text getter.
         tip.AutoPopDelay = 2000
+        If Not mShowDigitOnTooltip Then Exit Sub
         Select Case Me.InputType
             Case Inputs.Decimals
                 tip.SetToolTip(Me, NUM.GetStringOfNumber(Me.Text.Trim))
@@ -425,7 +434,7 @@ Partial Public Class RaldeVan : Inherits TextBox
                 If mAllowNegativeNumber Then
                     If HasNegative(Me.Text.Trim) Then
                         If CheckNegative(Me.Text.Trim) Then
-                            If mSeparator = True And Me.TextLength > 1 Then
+                            If mSeparator = True And Me.TextLength > 1 And IsNumeric(Me.Text.Trim) Then
                                 ' A lone "-" is excluded by TextLength > 1 because the empty
                                 ' remainder cannot convert to Double. The minus is stripped, the
                                 ' rest is parsed, and the result is negated before grouping.
@@ -438,13 +447,13 @@ Partial Public Class RaldeVan : Inherits TextBox
                             Me.Focus()
                         End If
                     Else
-                        If mSeparator = True And Me.TextLength > 0 Then
+                        If mSeparator = True And Me.TextLength > 0 And IsNumeric(Me.Text.Trim) Then
                             Text = FormatNumber(Me.Text.Trim, 0, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.True)
                             Me.SelectionStart = Me.TextLength
                         End If
                     End If
                 Else
-                    If mSeparator = True And Me.TextLength > 0 Then
+                    If mSeparator = True And Me.TextLength > 0 And IsNumeric(Me.Text.Trim) Then
                         Text = FormatNumber(Me.Text.Trim, 0, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.True)
                         Me.SelectionStart = Me.TextLength
                     End If
@@ -460,8 +469,8 @@ Partial Public Class RaldeVan : Inherits TextBox
     End Sub
 
     Private Sub RaldeVan_Validating(sender As Object, e As CancelEventArgs) Handles Me.Validating
-        ' When AllowNull is True, neither the empty check nor any format check runs.
-        If AllowNull = False Then
+        ' When AllowNull is True, only empty text skips the checks.
+        If AllowNull = False Or Not String.IsNullOrEmpty(Me.Text.Trim) Then
             If String.IsNullOrEmpty(Me.Text.Trim) Then
                 err.SetIconAlignment(Me, ErrorIconAlignment.MiddleLeft)
                 err.SetIconPadding(Me, 6)
@@ -473,8 +482,7 @@ Partial Public Class RaldeVan : Inherits TextBox
             End If
             Select Case mInputType
                 Case Inputs.NationalCode
-                    ' OrElse ensures CLng runs only on text that IsNumeric accepts.
-                    If Not IsNumeric(Me.Text.Trim) OrElse Not ValidateNcode(CLng(Me.Text.Trim)) Then
+                    If Not IsNumeric(Me.Text.Trim) OrElse Not ValidateNcode(Me.Text.Trim) Then
                         err.SetIconAlignment(Me, ErrorIconAlignment.MiddleLeft)
                         err.SetIconPadding(Me, 6)
                         err.SetError(Me, "کد ملی وارد شده معتبر نمی باشد")
