@@ -407,13 +407,13 @@ Partial Public Class RaldeVan : Inherits TextBox
     ''' </summary>
     Private tip As New ToolTip
     Private Sub RaldeVan_MouseHover(sender As Object, e As EventArgs) Handles Me.MouseHover
+        If Not mShowDigitOnTooltip Then Exit Sub
         Dim NUM As New NumToStr
         tip.IsBalloon = True
         tip.UseFading = True
         ' Shows the tip for 2000 ms. The text passed to NumToStr has no commas, because it comes
         ' through the Text getter.
         tip.AutoPopDelay = 2000
-        If Not mShowDigitOnTooltip Then Exit Sub
         Select Case Me.InputType
             Case Inputs.Decimals
                 tip.SetToolTip(Me, NUM.GetStringOfNumber(Me.Text.Trim))
