@@ -360,26 +360,25 @@ Public Class RaldeVan
         If Not Regex.IsMatch(NC, "\A[0-9]{10}\z") Then
             Return False
         End If
-        Dim Mins, I, Temp, SumT As Integer
-        Dim NnCode As String = NC.ToString
-        Temp = 10
-        SumT = 0
+        Dim remainder, I, weight, sum As Integer
+        weight = 10
+        sum = 0
 
         For I = 0 To 8
-            SumT += (Int32.Parse(NnCode.ToCharArray()(I).ToString())) * Temp
-            Temp -= 1
+            sum += (Int32.Parse(NC(I).ToString())) * weight
+            weight -= 1
         Next
         ' Example: for 123456789 the weighted sum is 210 and 210 Mod 11 = 1, so "1234567891" is
         ' accepted.
-        Mins = SumT Mod 11
-        If Mins < 2 Then
-            If Mins = Int32.Parse(NnCode.ToCharArray()(9)) Then
+        remainder = sum Mod 11
+        If remainder < 2 Then
+            If remainder = Int32.Parse(NC(9)) Then
                 Return True
             Else
                 Return False
             End If
         Else
-            If (11 - Mins) = Int32.Parse(NnCode.ToCharArray()(9)) Then
+            If (11 - remainder) = Int32.Parse(NC(9)) Then
                 Return True
             Else
                 Return False

@@ -308,22 +308,21 @@ Partial Public Class RaldeVan : Inherits TextBox
         If Not System.Text.RegularExpressions.Regex.IsMatch(NC, "\A[0-9]{10}\z") Then
             Return False
         End If
-        Dim nstr As String = NC.ToString
-        Dim cifr As Integer = 10
-        Dim somCod As Integer = 0
+        Dim weight As Integer = 10
+        Dim sum As Integer = 0
         For i As Integer = 0 To 8
-            somCod += Int32.Parse(nstr.ToCharArray()(i).ToString()) * cifr
-            cifr -= 1
+            sum += Int32.Parse(NC(i).ToString()) * weight
+            weight -= 1
         Next
-        Dim umod As Integer = somCod Mod 11
-        Dim kontrNey As Integer = Int32.Parse(nstr.ToCharArray()(9))
-        If umod < 2 Then
-            If umod = kontrNey Then
+        Dim remainder As Integer = sum Mod 11
+        Dim checkDigit As Integer = Int32.Parse(NC(9))
+        If remainder < 2 Then
+            If remainder = checkDigit Then
                 Return True
             Else : Return False
             End If
         Else
-            If (11 - umod = kontrNey) Then
+            If (11 - remainder = checkDigit) Then
                 Return True
             Else : Return False
             End If
