@@ -122,9 +122,7 @@ Public Class NumToStr
     ''' </summary>
     Private Function GetThree(ByVal Num As Integer) As String
 
-        Dim Answer As Integer = Num
-
-        Select Case Answer
+        Select Case Num
             Case Is < 10
                 Return Search(Num)
             Case Is < 100

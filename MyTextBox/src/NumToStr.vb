@@ -86,11 +86,9 @@ Public Class NumToStr
         Else
             lngNum = Convert.ToInt64(num)
         End If
-        Dim ln As Long
-        ln = Math.Abs(lngNum)
         ' The length is checked on the absolute value, so a minus sign does not count toward the
         ' 15 digits.
-        If (ln).ToString.Length > 15 Then
+        If Math.Abs(lngNum).ToString.Length > 15 Then
             Return "اعداد  تا 15 رقم مجاز می باشد"
         End If
 
