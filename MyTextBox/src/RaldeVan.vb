@@ -330,15 +330,15 @@ Partial Public Class RaldeVan : Inherits TextBox
     End Function
     ' Checks if the number of digits after the decelmal and the before the decelmal less thatn specified number
     Private Function Length(ByVal inputs As String) As Boolean
-        Dim decimal_length As Integer = 0
-        Dim abs_decimal_length As Integer = 0
+        Dim dot As Integer = 0
+        Dim des As Integer = 0
         Dim num As Long = 0
         ' Text that does not convert, such as a lone "-", a trailing "." or more than 19 digits, is
         ' no valid number.
         Try
-            If inputs.ToString.Contains(".") Then
-                decimal_length = inputs.ToString.IndexOf(".") + 1
-                abs_decimal_length = Convert.ToInt32(inputs.ToString.Substring(decimal_length))
+            If inputs.Contains(".") Then
+                dot = inputs.IndexOf(".") + 1
+                des = Convert.ToInt32(inputs.Substring(dot))
                 num = Convert.ToInt64(Math.Truncate(Convert.ToDecimal(inputs, Globalization.CultureInfo.InvariantCulture)))
             Else
                 num = Convert.ToInt64(inputs)
@@ -346,13 +346,12 @@ Partial Public Class RaldeVan : Inherits TextBox
         Catch ex As Exception
             Return False
         End Try
-        Dim abs_num As Long = Math.Abs(num)
-        If abs_num.ToString.Length > 15 Then
+        If Math.Abs(num).ToString.Length > 15 Then
             Return False
         Else
             ' The digits after the point as typed, so leading zeros count.
-            Dim abs_decimal As String = If(decimal_length > 0, inputs.Substring(decimal_length), "")
-            If abs_decimal.ToString.Length > 3 Then
+            Dim abs_decimal As String = If(dot > 0, inputs.Substring(dot), "")
+            If abs_decimal.Length > 3 Then
                 Return False
             Else
                 Return True
