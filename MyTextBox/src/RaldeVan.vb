@@ -122,13 +122,9 @@ Partial Public Class RaldeVan : Inherits TextBox
 #Region "Text Assignment"
     Public Overrides Property Text() As String
         Get
-            ' The condition is constant, so the getter always returns the text without thousands
-            ' separators. DecGroup, FormatNumber, Length and CLng all read this comma-free value.
-            If True Then
-                Return MyBase.Text.Replace(",", "")
-            Else
-                Return MyBase.Text
-            End If
+            ' The getter always returns the text without thousands separators. DecGroup,
+            ' FormatNumber and Length all read this comma-free value.
+            Return MyBase.Text.Replace(",", "")
         End Get
         Set(ByVal value As String)
             ' Mono raises TextChanged again for the same grouped text, because it compares the new
