@@ -479,7 +479,7 @@ Public Class RaldeVan
     ''' <summary>
     ''' Each box keeps one ToolTip for all its hovers.
     ''' </summary>
-    Private newToolTip As New System.Windows.Forms.ToolTip()
+    Private tip As New System.Windows.Forms.ToolTip()
 
     ''' <summary>
     ''' The Text getter has already removed commas, so the string matches the digit pattern
@@ -487,12 +487,12 @@ Public Class RaldeVan
     ''' </summary>
     Private Sub RaldeVan_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseHover
         Dim numtostr As NumToStr = New NumToStr()
-        newToolTip.IsBalloon = True
-        newToolTip.UseFading = True
-        newToolTip.AutoPopDelay = 2000
+        tip.IsBalloon = True
+        tip.UseFading = True
+        tip.AutoPopDelay = 2000
 
         If mShowDigitOnTooltip And (InputType = Inputs.Numbers Or InputType = Inputs.Decimals) Then
-            newToolTip.SetToolTip(Me, numtostr.GetStringOfNumber(Me.Text.Trim()))
+            tip.SetToolTip(Me, numtostr.GetStringOfNumber(Me.Text.Trim()))
         End If
 
     End Sub
@@ -507,7 +507,6 @@ Public Class RaldeVan
 
         Select Case mInputType
             Case Inputs.Numbers
-                Dim mVar As Int64
                 ' A lone '-' or empty text is left alone so the user can begin typing a negative
                 ' number.
                 If Me.Text.Trim = "-" Or String.IsNullOrEmpty(Me.Text.Trim) Then
@@ -521,8 +520,7 @@ Public Class RaldeVan
                         If mSeparator And Me.TextLength > 1 Then
                             ' The sign is removed and reapplied so that "N0" with fm controls the
                             ' grouping.
-                            mVar = ToInt64(Me.Text.Trim().Replace("-", String.Empty)) * -1
-                            Me.Text = mVar.ToString("N0", fm)
+                            Me.Text = (ToInt64(Me.Text.Trim().Replace("-", String.Empty)) * -1).ToString("N0", fm)
                             ' Assigning Text puts the caret at the start, so it is moved back to
                             ' the end for continued typing.
                             Me.SelectionStart = Me.TextLength
