@@ -1,5 +1,4 @@
 Public Class Form1
-#Region " Windows Form Designer generated code "
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
 
@@ -11,7 +10,6 @@ Public Class Form1
         End If
 
     End Sub
-#End Region
 
 
 End Class
