@@ -408,7 +408,7 @@ Public Class RaldeVan
 #Region "Group"
 
     ''' <summary>
-    ''' Retorna "strNumero" con los cero o decimales requeridos
+    ''' Retorna "strValor" con los cero o decimales requeridos
     ''' Agrupa los millares
     ''' </summary>
     Private Function DecGroup(ByVal strValor As String, Optional ByVal intNumDecimales As Integer = 0) As String
